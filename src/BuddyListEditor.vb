@@ -30,6 +30,16 @@ Public Class BuddyListEditor
         Next
     End Sub
 
+    ''' <summary>
+    ''' Preselects the group with this id.
+    ''' </summary>
+    Public Sub New(ByVal master As MasterGroup, ByVal groupID As UInt16)
+        Me.New(master)
+        For Each groupNode As TreeNode In Me.GroupTree.Nodes
+            If CType(groupNode.Tag, UInt16).Equals(groupID) Then Me.GroupTree.SelectedNode = groupNode
+        Next
+    End Sub
+
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Me.Close()
     End Sub
