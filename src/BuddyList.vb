@@ -33,7 +33,7 @@ Public Class BuddyList
     Protected Overrides Sub OnPaintBackground(ByVal pevent As System.Windows.Forms.PaintEventArgs)
         ' The relative path resolves against the process's current directory; the image's top-left
         ' corner sits 100 pixels left of and 200 pixels above the bottom-right corner.
-        pevent.Graphics.DrawImageUnscaled(Image.FromFile("img\buddylistbg.gif"), Me.Width - 100, Me.Height - 200)
+        pevent.Graphics.DrawImageUnscaled(Image.FromFile(IO.Path.Combine("img", "buddylistbg.gif")), Me.Width - 100, Me.Height - 200)
     End Sub
 
 #Region "Item events"
