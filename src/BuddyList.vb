@@ -301,6 +301,9 @@ Public Class BuddyList
         Dim group As Connection.SSI.GroupRecord = CType(state, Connection.SSI.GroupRecord)
         Dim ui As GroupNode = CType(group.Tag, GroupNode)
         ui.OnlineCount = ui.OnlineCount 'Updates the text of the group (with online counts)
+        If Not Me.NewBuddyWindow Is Nothing Then
+            Me.NewBuddyWindow.RenameGroup(group)
+        End If
     End Sub
 #End Region
 

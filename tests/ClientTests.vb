@@ -1,0 +1,139 @@
+''' <summary>
+''' The client's own rules, and its controls as the program builds them (run under X).
+''' </summary>
+<Collection("server")>
+Public Class ClientTests
+    Public Sub New()
+        Core.myAIMConfig = New ConfigurationClass
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
+        Return CType(parent.Controls.Find(name, True)(0), T)
+    End Function
+
+    <Fact>
+    Public Sub AwayMessageNameFallsBackToItsText()
+        Assert.Equal("Lunch", New AwayMessage("Out to lunch", "Lunch", False).MessageName)
+        Assert.Equal("Out to lunch back soon", New AwayMessage("Out to lunch" & ControlChars.CrLf & "back soon", "", False).MessageName)
+        Assert.Equal(New String("x"c, 27) & "...", New AwayMessage(New String("x"c, 40), Nothing, False).MessageName)
+    End Sub
+
+    <Fact>
+    Public Sub ConversationsAreKeyedByFoldedScreenName()
+        Dim windows As New ConvoWindowCollection
+        windows.Add("Some One", Nothing)
+        Assert.True(windows.Contains("someone"))
+        Assert.Equal({"someone"}, windows.Keys.Cast(Of String).ToArray())
+        Assert.Throws(Of ArgumentException)(Function() windows.Add("SOME ONE", Nothing))
+        windows.Remove("some one")
+        Assert.Equal(0, windows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub StoredUsersCountPasswordsAndKeepOneStartupUser()
+        Dim users As New StoredUserList
+        Dim first As New StoredUser("first", True, True)
+        Dim second As New StoredUser("second", True, True)
+        users.SetUser(first)
+        users.SetUser(second)
+        users.SetUser(New StoredUser("nopass", False, True))
+        Assert.Equal(2, users.WithPasswordCount)
+        Assert.Same(second, users.ConnectOnStartup)
+        Assert.False(first.ConnectOnStartup)
+        users.Remove("second")
+        Assert.Equal(1, users.WithPasswordCount)
+        Assert.Null(users.ConnectOnStartup)
+    End Sub
+
+    <Fact>
+    Public Sub ConfigurationClampsFontSizesAndFormatsTheTime()
+        Dim config As New ConfigurationClass
+        config.MyFont = New Font(FontFamily.GenericSansSerif, 9.75!)
+        Assert.Equal(10.0!, config.MyFont.Size)
+        config.MyFont = New Font(FontFamily.GenericSansSerif, 33)
+        Assert.Equal(38.0!, config.MyFont.Size)
+        config.MyFont = New Font(FontFamily.GenericSansSerif, 60)
+        Assert.Equal(38.0!, config.MyFont.Size)
+        config.TimeStampFormat = "[%h-%m-%s]"
+        Assert.Matches("^\[\d\d-\d\d-\d\d\]$", config.TimeString)
+    End Sub
+
+    <Fact>
+    Public Sub ConversationSendsHtmlAndShowsItStripped()
+        Core.myAIMConfig.MyFontColor = Color.FromArgb(255, 0, 10)
+        Dim window As New ConvoWindow
+        Assert.Equal("<HTML><BODY><font face=""" & Core.myAIMConfig.MyFont.Name & """><font size=""2""><font color=""#ff000a"">a&lt;b<br>c</BODY></HTML>",
+                     window.EncodeHTML("a<b" & ControlChars.CrLf & "c"))
+        Assert.Equal("a" & ControlChars.CrLf & "x & y", window.StripHTML("a<br><b>x</b> &amp; y"))
+        window.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BuddyListShowsGroupsWithCountsAndOfflineLast()
+        Dim data As New SSIData
+        Dim friends As New GroupRecord("Friends", 1)
+        Dim family As New GroupRecord("Family", 2)
+        data.Master.Groups.AddRange({friends, family})
+        Dim online As New BuddyRecord("On Line", 1, 1)
+        online.IsOnline = True
+        friends.AddBuddy(online)
+        friends.AddBuddy(New BuddyRecord("Off Line", 1, 2))
+        family.AddBuddy(New BuddyRecord("Away One", 2, 3))
+        family.Buddies(0).IsOnline = True
+        family.Buddies(0).IsAway = True
+
+        Dim list As New BuddyList
+        list.LoadBuddyList(data)
+        Assert.Equal({"Friends (1/2)", "Family (1/1)", "Offline"}, list.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
+        Assert.Equal("Off Line", list.Nodes(2).Nodes(0).Text)
+        Assert.Equal({2, 3, 4}, {list.Nodes(0).Nodes(0).ImageIndex, list.Nodes(1).Nodes(0).ImageIndex, list.Nodes(2).Nodes(0).ImageIndex})
+
+        online.IsOnline = False
+        list.UpdateStatus(online)
+        Assert.Equal("Friends (0/2)", list.Nodes(0).Text)
+        Assert.Equal(2, list.Nodes(2).Nodes.Count)
+        list.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PrettyButtonPaintsEachStyle()
+        Dim button As New PrettyButton
+        Using canvas As New Bitmap(20, 20)
+            button.DrawToBitmap(canvas, New Rectangle(0, 0, 20, 20))
+            button.ImageStyle = PrettyButton.ButtonStyle.Cross
+            button.DrawToBitmap(canvas, New Rectangle(0, 0, 20, 20))
+        End Using
+        button.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AwayMessageWindowRaisesDoneWithTheUsersChoices()
+        Dim window As New NewAwayMessageWindow
+        Dim done As New List(Of String)
+        AddHandler window.Done, Sub(message, save, away) done.Add(message.MessageName & "|" & message.Message & "|" & message.AutoReply & "|" & save & "|" & away)
+        window.MessageName = "Lunch"
+        window.Message = "Out to lunch"
+        window.AutoReply = False
+        Find(Of CheckBox)(window, "chkSave").Checked = False
+        window.Show()
+        Find(Of Button)(window, "btnOK").PerformClick()
+        Assert.Equal({"Lunch|Out to lunch|False|False|True"}, done.ToArray())
+
+        Dim editor As New NewAwayMessageWindow
+        editor.MustSave = True
+        editor.CanChangeName = False
+        Assert.False(Find(Of CheckBox)(editor, "chkSave").Visible)
+        Assert.True(Find(Of TextBox)(editor, "txtName").ReadOnly)
+        window.Dispose()
+        editor.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BuddyEditorPreselectsTheGivenGroup()
+        Dim master As New MasterGroup
+        master.Groups.AddRange({New GroupRecord("Friends", 1), New GroupRecord("Family", 2)})
+        Dim editor As New BuddyListEditor(master, 2)
+        Assert.Equal("Family", Find(Of TreeView)(editor, "GroupTree").SelectedNode.Text)
+        editor.Dispose()
+    End Sub
+End Class
