@@ -47,7 +47,7 @@ Partial Class StatusPanel
         Me.lblScreenName.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lblScreenName.Location = New System.Drawing.Point(40, 22)
         Me.lblScreenName.Name = "lblScreenName"
-        Me.lblScreenName.Size = New System.Drawing.Size(104, 16)
+        Me.lblScreenName.Size = New System.Drawing.Size(104, 17)
         Me.lblScreenName.TabIndex = 1
         Me.lblScreenName.Text = "ScreenName"
         Me.lblScreenName.TextAlign = System.Drawing.ContentAlignment.MiddleLeft

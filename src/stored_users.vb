@@ -93,7 +93,7 @@
                 For Each u As StoredUser In New ArrayList(sul.Values)
                     ' The path is relative to the current directory. A user whose data file no
                     ' longer exists is dropped from the list.
-                    If IO.File.Exists("users\" & u.ScreenName & "\data.usr") = False Then
+                    If IO.File.Exists(IO.Path.Combine("users", u.ScreenName, "data.usr")) = False Then
                         sul.Remove(u.ScreenName)
                     End If
                 Next

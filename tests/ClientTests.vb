@@ -43,6 +43,20 @@ Public Class ClientTests
         users.Remove("second")
         Assert.Equal(1, users.WithPasswordCount)
         Assert.Null(users.ConnectOnStartup)
+
+        ' Loading drops the users whose data file is gone, relative to the current folder.
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(IO.Path.Combine(folder, "users", "first"))
+        IO.File.WriteAllText(IO.Path.Combine(folder, "users", "first", "data.usr"), "")
+        Dim previous As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = folder
+        Try
+            users.Save("users.dat")
+            Assert.Equal({"first"}, StoredUserList.Load("users.dat").Keys.Cast(Of String).ToArray())
+        Finally
+            Environment.CurrentDirectory = previous
+            IO.Directory.Delete(folder, True)
+        End Try
     End Sub
 
     <Fact>
