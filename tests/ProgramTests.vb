@@ -1,0 +1,60 @@
+''' <summary>
+''' The main window as the program starts it, against the stand-in server.
+''' </summary>
+<Collection("server")>
+Public Class ProgramTests
+    Private ReadOnly Server As ServerFixture
+
+    Public Sub New(ByVal server As ServerFixture)
+        Me.Server = server
+    End Sub
+
+    Private Shared Sub PumpUntil(ByVal condition As Func(Of Boolean))
+        Dim deadline As Date = Date.Now.AddSeconds(10)
+        Do Until condition()
+            If Date.Now > deadline Then Throw New TimeoutException("The window never got there.")
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub StartupUserSignsInShowsTheListAndReceivesAMessage()
+        Core.myAIMConfig = New ConfigurationClass
+        Core.myAIMConfig.Server = "127.0.0.1"
+        Core.myAIMConfig.Port = Server.Port
+        Dim userFolder As String = IO.Path.Combine(Application.StartupPath, "users", "Alice Tester")
+        IO.Directory.CreateDirectory(userFolder)
+        Dim alice As New Connection.UserPackage("Alice Tester", "alicepass")
+        alice.SavePassword = True
+        alice.ConnectOnStartup = True
+        alice.SaveToFile(IO.Path.Combine(userFolder, "data.usr"))
+        Dim users As New StoredUserList
+        users.SetUser(New StoredUser(alice))
+        users.Save("users.dat")
+        Dim window As New MainForm
+        Try
+            window.Show()
+            PumpUntil(Function() window.List.Nodes.Count = 3)
+            Assert.Equal("Buddies (0/2)", window.List.Nodes(0).Text)
+            Assert.Equal("Alice Tester", Core.MainSocket.User.FullScreenName)
+
+            Dim bobStatuses As Waiting(Of ConnectionStatusEventArgs) = Nothing
+            Dim bob As OscarSocket = Server.SignOn("Bob Tester", "bobpass", bobStatuses)
+            PumpUntil(Function() window.List.Nodes(0).Text = "Buddies (1/2)")
+            bob.SendMessage(New Connection.Message("Alice Tester", "<HTML><BODY>hello &amp; bye</BODY></HTML>", False))
+            PumpUntil(Function() Application.OpenForms.OfType(Of ConvoWindow).Any())
+            Dim conversation As ConvoWindow = Application.OpenForms.OfType(Of ConvoWindow).First()
+            Assert.Equal("Bob Tester - Instant Message", conversation.Text)
+            Dim shown As RichTextBox = CType(conversation.Controls.Find("ConvoTextBox", True)(0), RichTextBox)
+            Assert.Contains("Bob Tester: hello & bye", shown.Text)
+            bob.Disconnect()
+            Core.MainSocket.Disconnect()
+            PumpUntil(Function() Core.MainSocket.User.SSI Is Nothing OrElse window.Controls.Find("OfflineView", True)(0).Visible)
+        Finally
+            window.Dispose()
+            IO.File.Delete("users.dat")
+            IO.Directory.Delete(IO.Path.Combine(Application.StartupPath, "users"), True)
+        End Try
+    End Sub
+End Class
