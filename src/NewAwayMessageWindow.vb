@@ -40,7 +40,8 @@ Public Class NewAwayMessageWindow
     End Property
 
     ''' <summary>
-    ''' When set, the message is always saved and the save choice is not offered.
+    ''' When set, the window only edits the stored messages: the message is always saved, and
+    ''' neither the save choice nor going away is offered.
     ''' </summary>
     Public Property MustSave() As Boolean
         Get
@@ -48,7 +49,9 @@ Public Class NewAwayMessageWindow
         End Get
         Set(ByVal Value As Boolean)
             chkSave.Visible = Not Value
-            If Value Then chkSave.Checked = True
+            chkGoAway.Visible = Not Value
+            chkSave.Checked = chkSave.Checked Or Value
+            chkGoAway.Checked = chkGoAway.Checked And Not Value
         End Set
     End Property
 

@@ -136,7 +136,7 @@ Public Class ClientTests
         Dim editor As New NewAwayMessageWindow
         editor.MustSave = True
         editor.CanChangeName = False
-        Assert.False(Find(Of CheckBox)(editor, "chkSave").Visible)
+        Assert.False(Find(Of CheckBox)(editor, "chkSave").Visible Or Find(Of CheckBox)(editor, "chkGoAway").Visible)
         Assert.True(Find(Of TextBox)(editor, "txtName").ReadOnly)
         window.Dispose()
         editor.Dispose()
