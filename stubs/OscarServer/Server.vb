@@ -177,10 +177,7 @@ Public Class Server
                 End If
             Case &H40006, &H40014
                 Dim header As Byte() = r.ReadBytes(10)
-                Dim target As Session = Nothing
-                SyncLock State
-                    Online.TryGetValue(UserInfo.Normalize(r.ReadScreenName()), target)
-                End SyncLock
+                Dim target As Session = OnlineSession(r.ReadScreenName())
                 If target Is Nothing Then Return
                 Dim w As New PacketWriter
                 w.WriteBytes(header)
@@ -203,14 +200,22 @@ Public Class Server
                 End SyncLock
                 session.Connection.WriteSnac(&H13, &HE, results.ToArray())
                 For Each name As String In added
-                    Dim buddy As Session = Nothing
-                    SyncLock State
-                        Online.TryGetValue(UserInfo.Normalize(name), buddy)
-                    End SyncLock
+                    Dim buddy As Session = OnlineSession(name)
                     If buddy IsNot Nothing Then Tell(session, buddy, &HB)
                 Next
         End Select
     End Sub
+
+    ''' <summary>
+    ''' The signed-on session of that screen name, or Nothing.
+    ''' </summary>
+    Private Function OnlineSession(ByVal screenName As String) As Session
+        Dim found As Session = Nothing
+        SyncLock State
+            Online.TryGetValue(UserInfo.Normalize(screenName), found)
+        End SyncLock
+        Return found
+    End Function
 
     ''' <summary>
     ''' Applies one add (8), update (9) or delete (0x0A) to the account's list and returns its
@@ -234,11 +239,10 @@ Public Class Server
             Return SSIEditResult.Success
         End If
         If group Is Nothing Then Return SSIEditResult.ItemNotFound
-        Dim name As String = UserInfo.Normalize(item.Name)
         Select Case subtype
             Case 8
                 If Not Regex.IsMatch(item.Name, "^[A-Za-z][A-Za-z0-9 ]{2,15}$") Then Return SSIEditResult.ScreenNameInvalid
-                If group.Buddies.Any(Function(b) UserInfo.Normalize(b.ScreenName) = name) Then Return SSIEditResult.BuddyExists
+                If list.FindBuddies(item.Name).Any(Function(b) b.Group Is group) Then Return SSIEditResult.BuddyExists
                 group.AddBuddy(CType(item, BuddyRecord))
             Case 9
                 If Not group.Buddies.Any(Function(b) b.ItemID = item.ItemID) Then Return SSIEditResult.ItemNotFound
