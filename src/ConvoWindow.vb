@@ -396,11 +396,12 @@ Public Class ConvoWindow
     End Sub
 
     Private Sub MessageToSendTextBoxKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MessageToSendTextBox.KeyDown
-        ' Enter sends and Shift+Enter inserts a new line. Handled keeps the Enter from going on to
-        ' the box.
+        ' Enter sends and Shift+Enter inserts a new line. SuppressKeyPress keeps the Enter from
+        ' going on to the box; Handled alone does not under Mono.
         If e.KeyCode = Keys.Enter AndAlso Not e.Shift Then
             Me.Send()
             e.Handled = True
+            e.SuppressKeyPress = True
         End If
     End Sub
 

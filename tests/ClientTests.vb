@@ -82,6 +82,32 @@ Public Class ClientTests
         window.Dispose()
     End Sub
 
+    ''' <summary>Hands the box the key-down and character messages that Mono makes of each key press.</summary>
+    Private Shared Sub Press(ByVal box As Control, ByVal keys As String)
+        Dim wndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        For Each key As Char In keys
+            Dim code As Integer = If(key = ControlChars.Cr, Windows.Forms.Keys.Enter, AscW(Char.ToUpper(key)))
+            wndProc.Invoke(box, {Windows.Forms.Message.Create(box.Handle, &H100, New IntPtr(code), IntPtr.Zero)})
+            wndProc.Invoke(box, {Windows.Forms.Message.Create(box.Handle, &H102, New IntPtr(AscW(key)), IntPtr.Zero)})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EnterSendsTheLineAndLeavesTheBoxEmpty()
+        Core.myAIMConfig.LogConversations = False
+        Dim window As New ConvoWindow
+        window.WindowUser = New UserPackage("Me Myself", "secret")
+        window.WindowBuddy = New BuddyRecord("Some One", 1, 1)
+        Dim sent As New List(Of String)
+        AddHandler window.SendMessage, Sub(ByRef message As Connection.Message) sent.Add(window.StripHTML(message.MessageString))
+        window.Show()
+        Dim box As RichTextBox = Find(Of RichTextBox)(window, "MessageToSendTextBox")
+        Press(box, "one" & ControlChars.Cr & "two" & ControlChars.Cr)
+        Assert.Equal({"one", "two"}, sent.ToArray())
+        Assert.Equal("", box.Text)
+        window.Dispose()
+    End Sub
+
     <Fact>
     Public Sub BuddyListShowsGroupsWithCountsAndOfflineLast()
         Dim data As New SSIData
