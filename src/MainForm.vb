@@ -201,6 +201,10 @@ Public Class MainForm
 
             Core.myAIMConfig.SaveToFile()
 
+            ' Mono's NotifyIcon(components) does not join the container, so the form's Dispose
+            ' misses it, and its finalizer at shutdown spins or crashes taking the icon away.
+            Notify.Dispose()
+
             MyBase.OnClosing(e)
         End If
     End Sub
@@ -268,14 +272,15 @@ Public Class MainForm
         ' The state is remembered so RestoreFromTray returns to maximized or normal as it was.
         PreviousWindowState = Me.WindowState
         Me.WindowState = FormWindowState.Minimized
-        Me.ShowInTaskbar = False
+        ' Hide, not ShowInTaskbar: changing that recreates the window, and Mono then loads it again.
+        Me.Hide()
     End Sub
 
     Private Sub RestoreFromTray()
         ' This does nothing if the window is already showing.
-        If Me.WindowState = FormWindowState.Minimized Then
+        If Not Me.Visible Then
+            Me.Show()
             Me.WindowState = PreviousWindowState
-            Me.ShowInTaskbar = True
         End If
     End Sub
 

@@ -20,18 +20,7 @@ Public Class ProgramTests
 
     <Fact>
     Public Sub StartupUserSignsInShowsTheListAndReceivesAMessage()
-        Core.myAIMConfig = New ConfigurationClass
-        Core.myAIMConfig.Server = "127.0.0.1"
-        Core.myAIMConfig.Port = Server.Port
-        Dim userFolder As String = IO.Path.Combine(Application.StartupPath, "users", "Alice Tester")
-        IO.Directory.CreateDirectory(userFolder)
-        Dim alice As New Connection.UserPackage("Alice Tester", "alicepass")
-        alice.SavePassword = True
-        alice.ConnectOnStartup = True
-        alice.SaveToFile(IO.Path.Combine(userFolder, "data.usr"))
-        Dim users As New StoredUserList
-        users.SetUser(New StoredUser(alice))
-        users.Save("users.dat")
+        SaveAlice(True)
         Dim window As New MainForm
         Try
             window.Show()
@@ -53,8 +42,52 @@ Public Class ProgramTests
             PumpUntil(Function() Core.MainSocket.User.SSI Is Nothing OrElse window.Controls.Find("OfflineView", True)(0).Visible)
         Finally
             window.Dispose()
-            IO.File.Delete("users.dat")
-            IO.Directory.Delete(IO.Path.Combine(Application.StartupPath, "users"), True)
+            DeleteUsers()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub CloseSendsTheWindowToTheTrayAndTheTrayMenuBringsItBack()
+        SaveAlice(False)
+        Dim window As New MainForm
+        Try
+            window.Show()
+            Application.DoEvents()
+            Dim handle As IntPtr = window.Handle
+            window.Menu.MenuItems(0).MenuItems.Cast(Of MenuItem).Single(Function(item) item.Text = "Close").PerformClick()
+            Application.DoEvents()
+            Assert.False(window.Visible)
+            Dim restore As MenuItem = CType(GetType(MainForm).GetProperty("TrayMenuRestore", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(window), MenuItem)
+            restore.PerformClick()
+            Application.DoEvents()
+            Assert.True(window.Visible)
+            Assert.Equal(FormWindowState.Normal, window.WindowState)
+            ' Under Mono a new window raises Load again, which runs the start-up again.
+            Assert.Equal(handle, window.Handle)
+        Finally
+            window.Dispose()
+            DeleteUsers()
+        End Try
+    End Sub
+
+    ''' <summary>Saves Alice with her password, as the Sign In dialog does, against the stand-in.</summary>
+    Private Sub SaveAlice(ByVal connectOnStartup As Boolean)
+        Core.myAIMConfig = New ConfigurationClass
+        Core.myAIMConfig.Server = "127.0.0.1"
+        Core.myAIMConfig.Port = Server.Port
+        Dim userFolder As String = IO.Path.Combine(Application.StartupPath, "users", "Alice Tester")
+        IO.Directory.CreateDirectory(userFolder)
+        Dim alice As New Connection.UserPackage("Alice Tester", "alicepass")
+        alice.SavePassword = True
+        alice.ConnectOnStartup = connectOnStartup
+        alice.SaveToFile(IO.Path.Combine(userFolder, "data.usr"))
+        Dim users As New StoredUserList
+        users.SetUser(New StoredUser(alice))
+        users.Save("users.dat")
+    End Sub
+
+    Private Shared Sub DeleteUsers()
+        IO.File.Delete("users.dat")
+        IO.Directory.Delete(IO.Path.Combine(Application.StartupPath, "users"), True)
     End Sub
 End Class
