@@ -178,6 +178,8 @@ Public Class MainForm
 #End Region
 
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        ' Mono scales the form by its font just before this, which grew the saved size at each start.
+        Me.Size = Core.myAIMConfig.LastWH
         OfflineView.UpdateUsers()
     End Sub
 

@@ -47,12 +47,14 @@ Public Class ProgramTests
     End Sub
 
     <Fact>
-    Public Sub CloseSendsTheWindowToTheTrayAndTheTrayMenuBringsItBack()
+    Public Sub SavedSizeComesBackAndCloseSendsTheWindowToTheTray()
         SaveAlice(False)
+        Core.myAIMConfig.LastWH = New Size(450, 520)
         Dim window As New MainForm
         Try
             window.Show()
             Application.DoEvents()
+            Assert.Equal(New Size(450, 520), window.Size)
             Dim handle As IntPtr = window.Handle
             window.Menu.MenuItems(0).MenuItems.Cast(Of MenuItem).Single(Function(item) item.Text = "Close").PerformClick()
             Application.DoEvents()
