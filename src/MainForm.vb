@@ -275,6 +275,12 @@ Public Class MainForm
         PreviousWindowState = Me.WindowState
         Me.WindowState = FormWindowState.Minimized
         ' Hide, not ShowInTaskbar: changing that recreates the window, and Mono then loads it again.
+        ' Hiding makes Mono anchor the children anew from their bounds, and a hidden offline view
+        ' has missed any resize since, so it is laid out once first.
+        If Not OfflineView.Visible Then
+            OfflineView.Show()
+            OfflineView.Hide()
+        End If
         Me.Hide()
     End Sub
 

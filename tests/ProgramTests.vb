@@ -56,6 +56,10 @@ Public Class ProgramTests
             Application.DoEvents()
             Assert.Equal(New Size(450, 520), window.Size)
             Dim handle As IntPtr = window.Handle
+            ' Signed in, the offline view is hidden and misses a resize of the window.
+            Dim offline As Control = window.Controls.Find("OfflineView", True)(0)
+            offline.Hide()
+            window.Width += 60
             window.Menu.MenuItems(0).MenuItems.Cast(Of MenuItem).Single(Function(item) item.Text = "Close").PerformClick()
             Application.DoEvents()
             Assert.False(window.Visible)
@@ -66,6 +70,8 @@ Public Class ProgramTests
             Assert.Equal(FormWindowState.Normal, window.WindowState)
             ' Under Mono a new window raises Load again, which runs the start-up again.
             Assert.Equal(handle, window.Handle)
+            offline.Show()
+            Assert.Equal(window.ClientSize.Width, offline.Width)
         Finally
             window.Dispose()
             DeleteUsers()
