@@ -7,6 +7,9 @@ Partial Class MainForm
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            ' Mono's NotifyIcon(components) does not join the container, so it is disposed here;
+            ' left to its finalizer at shutdown, it spins or crashes taking the icon away.
+            Notify.Dispose()
         End If
         MyBase.Dispose(disposing)
     End Sub

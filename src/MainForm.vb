@@ -203,10 +203,6 @@ Public Class MainForm
 
             Core.myAIMConfig.SaveToFile()
 
-            ' Mono's NotifyIcon(components) does not join the container, so the form's Dispose
-            ' misses it, and its finalizer at shutdown spins or crashes taking the icon away.
-            Notify.Dispose()
-
             MyBase.OnClosing(e)
         End If
     End Sub
