@@ -17,7 +17,7 @@
                 m = Message.Replace(ControlChars.CrLf, " ")
                 ' A 40-character message without line breaks becomes its first 27 characters plus
                 ' "...", 30 characters in all.
-                If Message.Length > 30 Then
+                If m.Length > 30 Then
                     m = m.Substring(0, 27) & "..."
                 End If
                 Return m

@@ -181,6 +181,8 @@ Public Class BuddyList
 #Region "Buddy list UI"
     Public Function CreateBuddyNode(ByVal buddy As Connection.SSI.BuddyRecord) As BuddyNode
         Dim node As BuddyNode = New BuddyNode(buddy)
+        ' A reload makes new nodes for the same records, which keep one handler.
+        RemoveHandler buddy.StatusChanged, AddressOf StatusChanged
         AddHandler buddy.StatusChanged, AddressOf StatusChanged
         Return node
     End Function
@@ -228,7 +230,7 @@ Public Class BuddyList
                 Me.EndUpdate()
             End If
 
-            If JustOnline = False And myAIMConfig.PlayEventSounds = True Then
+            If (sender.WasOnline = True And JustOnline = False And myAIMConfig.PlayEventSounds = True) Then
                 PlayWave(myAIMConfig.SignoutSound)
             End If
 
@@ -366,6 +368,7 @@ Public Class BuddyList
         If Window.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Me.AddGroup(Window.GroupName)
         End If
+        Window.Dispose()
     End Sub
 
     Private Sub GroupMenuRenameGroupClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GroupMenuRenameGroup.Click
@@ -377,6 +380,7 @@ Public Class BuddyList
                 Me.RenameGroup(SelectedGroup, Window.GroupName)
             End If
         End If
+        Window.Dispose()
     End Sub
 
     Private Sub BuddyMenuShowLogClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BuddyMenuShowLog.Click

@@ -111,5 +111,6 @@ Public Class BuddyListEditor
         If response = Windows.Forms.DialogResult.OK Then
             RaiseEvent NewGroup(nameWindow.GroupName)
         End If
+        nameWindow.Dispose()
     End Sub
 End Class

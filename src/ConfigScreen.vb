@@ -52,7 +52,6 @@ Public Class ConfigScreen
         If (IsNumeric(txtPort.Text)) Then myAIMConfig.Port = CType(txtPort.Text, Integer)
         If (txtTimeStampFormat.Text.Length > 0) Then myAIMConfig.TimeStampFormat = txtTimeStampFormat.Text
 
-        myAIMConfig.TimeStampFormat = txtTimeStampFormat.Text
         myAIMConfig.UseTimeStamp = chkUseTimeStamps.Checked
         myAIMConfig.LogConversations = chkLogConversations.Checked
         myAIMConfig.PlayMessageSounds = chkPlayMessageSounds.Checked
@@ -67,6 +66,7 @@ Public Class ConfigScreen
         awaywindow.MustSave = True
         AddHandler awaywindow.Done, AddressOf AddAwayMessage
         awaywindow.ShowDialog()
+        awaywindow.Dispose()
     End Sub
 
     Private Sub AddAwayMessage(ByVal message As AwayMessage, ByVal save As Boolean, ByVal away As Boolean)
@@ -103,6 +103,7 @@ Public Class ConfigScreen
             awaywindow.AutoReply = message.AutoReply
             AddHandler awaywindow.Done, AddressOf Me.EditMessage
             awaywindow.ShowDialog()
+            awaywindow.Dispose()
         End If
 
     End Sub

@@ -87,6 +87,8 @@ Public Class ConnectDialog
             'if the specified user is the autologin user, checkbox is enabled
             If updateUser Is Users.ConnectOnStartup Then
                 Me.AutoLogin = True
+            Else
+                Me.AutoLogin = False
             End If
         End If
     End Sub
@@ -103,9 +105,9 @@ Public Class ConnectDialog
     End Sub
 
     Private Sub txtPasswordGotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPassword.GotFocus
-        ' Any focus on the box drops the stored-password flag and clears the placeholder, so
-        ' the user must retype; Save password keeps its current state.
-        PasswordSet = False
+        ' Focus on the box drops the stored-password flag and clears the placeholder, so the
+        ' user must retype; a password already typed stays. Save password keeps its state.
+        If PasswordSet Then PasswordSet = False
     End Sub
 
 #End Region

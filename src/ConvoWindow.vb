@@ -208,7 +208,7 @@ Public Class ConvoWindow
 
     '-----------------------------------------------
     Public Function StripHTML(ByVal strHTML As String) As String
-        Dim Str As String = Replace(strHTML, "<br>", Chr(13) & Chr(10))
+        Dim Str As String = Replace(strHTML, "<br>", Chr(13) & Chr(10), Compare:=CompareMethod.Text)
         ' Line breaks are turned into CRLF first because the next step removes every tag, <br>
         ' included. The lazy pattern also matches tags that span lines.
         Str = Regex.Replace(Str, "<(.|\n)+?>", "")
@@ -244,10 +244,11 @@ Public Class ConvoWindow
 #End Region
 
     ''' <summary>
-    ''' LogStream is only opened in the WindowBuddy setter when logging is on, so callers check
-    ''' LogConversations first.
+    ''' LogStream is only opened in the WindowBuddy setter when logging is on, so a window opened
+    ''' while logging was off writes nothing, even once logging is turned on.
     ''' </summary>
     Public Sub WriteToLog(ByVal logMessage As String)
+        If LogStream Is Nothing Then Exit Sub
         LogStream.WriteLine(logMessage)
         LogStream.Flush()
     End Sub
@@ -432,12 +433,13 @@ Public Class ConvoWindow
     Private Sub SendButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SendButton.Click
         Me.Send()
     End Sub
-    Private Sub ConvoTextBoxKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ConvoTextBox.KeyDown
-        ' Typing into the read-only conversation box moves focus to the input box and replays the
-        ' key there.
-        If Not Me.IsInputKey(e.KeyCode) Then
+    Private Sub ConvoTextBoxKeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ConvoTextBox.KeyPress
+        ' Typing a character into the read-only conversation box moves focus to the input box and
+        ' puts the character there; Ctrl shortcuts such as copy stay with the conversation box.
+        If Not Char.IsControl(e.KeyChar) Then
             MessageToSendTextBox.Focus()
-            SendKeys.Send(Chr(e.KeyValue))
+            MessageToSendTextBox.SelectedText = e.KeyChar
+            e.Handled = True
         End If
     End Sub
 
@@ -448,11 +450,13 @@ Public Class ConvoWindow
         If FontPicker.ShowDialog = Windows.Forms.DialogResult.OK Then
             Core.myAIMConfig.MyFont = FontPicker.Font
             Core.myAIMConfig.MyFontColor = FontPicker.Color
+            FontChange()
         End If
     End Sub
 
     Private Sub FontChange()
         MessageToSendTextBox.Font = Core.myAIMConfig.MyFont
+        MessageToSendTextBox.ForeColor = Core.myAIMConfig.MyFontColor
     End Sub
 
     Protected Overrides Sub OnClosing(ByVal e As System.ComponentModel.CancelEventArgs)
@@ -501,12 +505,11 @@ Public Class ConvoWindow
 
     Private Sub ConvoTextBox_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkClickedEventArgs) Handles ConvoTextBox.LinkClicked
         Dim target As Uri = ParseLink(e.LinkText)
-        ' Links that parse as file or UNC paths are refused, so only other links reach
-        ' Process.Start.
-        If target Is Nothing OrElse target.IsFile OrElse target.IsUnc Then
+        ' Only web and mail links are opened, and the address that was checked is the one started.
+        If target Is Nothing OrElse Array.IndexOf(New String() {Uri.UriSchemeHttp, Uri.UriSchemeHttps, Uri.UriSchemeFtp, Uri.UriSchemeMailto}, target.Scheme) < 0 Then
             Exit Sub
         End If
-        System.Diagnostics.Process.Start(e.LinkText)
+        System.Diagnostics.Process.Start(target.AbsoluteUri)
     End Sub
 
     Private Function ParseLink(ByVal linkText As String) As Uri

@@ -27,8 +27,8 @@ Public Class GroupNameWindow
     End Property
 
     ''' <summary>
-    ''' Runs for the OK button and for the form itself; an empty name shows an error and cancels
-    ''' validation. A name of only spaces passes.
+    ''' Runs for the OK button, also from its click, and for the form itself; an empty name shows
+    ''' an error and cancels validation. A name of only spaces passes.
     ''' </summary>
     Private Sub btnOK_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles btnOK.Validating, MyBase.Validating
         If GroupName.Length = 0 Then
@@ -40,6 +40,10 @@ Public Class GroupNameWindow
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-
+        ' The button's Validating runs only when the focus leaves it, which a click or Enter does
+        ' not do, so it is run here; an empty name keeps the dialog open.
+        Dim check As New System.ComponentModel.CancelEventArgs
+        btnOK_Validating(sender, check)
+        If check.Cancel Then Me.DialogResult = System.Windows.Forms.DialogResult.None
     End Sub
 End Class

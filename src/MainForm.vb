@@ -318,6 +318,7 @@ Public Class MainForm
         Select Case e.StatusCode
 
             Case ConnectionStatus.Offline
+                SetOffline()
                 Me.Disconnected(e.ErrorArgs)
                 ' Only ExitApp sets CanExit, so this finishes an exit that was waiting for the
                 ' disconnect.

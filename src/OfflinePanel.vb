@@ -179,6 +179,11 @@ Public Class OfflinePanel
 
     Private Sub LoginWith(ByRef user As StoredUser)
         SelectedUser = GetUser(user.ScreenName)
+        ' Without the user's data file the name and password are asked for again.
+        If SelectedUser Is Nothing Then
+            GetFromWindow()
+            Exit Sub
+        End If
         ' SavePassword stays on so that signing in from a listed entry keeps its password saved.
         SelectedUser.SavePassword = True
         MainSocket.User = SelectedUser

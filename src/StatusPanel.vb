@@ -55,6 +55,7 @@ Public Class StatusPanel
         ' becomes 74.
         lblScreenName.Width = CType(g.MeasureString(lblScreenName.Text, lblScreenName.Font).Width, Integer)
         lblStatus.Left = lblScreenName.Left + lblScreenName.Width
+        g.Dispose()
     End Sub
 
     Protected Overrides Sub OnPaintBackground(ByVal pevent As PaintEventArgs)
@@ -85,5 +86,6 @@ Public Class StatusPanel
     Protected Overrides Sub OnResize(ByVal e As System.EventArgs)
         ' Repaints the whole panel so the gradient is redrawn to the new size.
         Me.Invalidate()
+        MyBase.OnResize(e)
     End Sub
 End Class

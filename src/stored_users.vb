@@ -2,7 +2,8 @@
     Inherits System.Collections.DictionaryBase
 
     ''' <summary>
-    ''' This counts only users added with a password through SetUser, and is lowered in Remove.
+    ''' This counts only users added with a password through SetUser, and is lowered in Remove,
+    ''' which SetUser also calls for the entry it replaces.
     ''' </summary>
     Dim StoredUserListWithPasswordCount As Integer
     Dim StoredUserListConnectOnStartup As StoredUser
@@ -30,6 +31,7 @@
     ''' one user keeps the startup flag, because the previous user's flag is cleared.
     ''' </summary>
     Public Sub SetUser(ByRef value As StoredUser)
+        Me.Remove(value.ScreenName)
         Dictionary.Item(value.ScreenName) = value
         If value.HasPassword = True Then
             StoredUserListWithPasswordCount = StoredUserListWithPasswordCount + 1

@@ -11,11 +11,25 @@ Public Class ClientTests
         Return CType(parent.Controls.Find(name, True)(0), T)
     End Function
 
+    ''' <summary>Closes each modal window the code opens, as the user would, and keeps its title.</summary>
+    Friend Shared Function CloseModals(ByVal titles As List(Of String)) As Timer
+        Dim closer As New Timer With {.Interval = 100}
+        AddHandler closer.Tick, Sub()
+                                    For Each modal As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToArray()
+                                        titles.Add(modal.Text)
+                                        modal.Close()
+                                    Next
+                                End Sub
+        closer.Start()
+        Return closer
+    End Function
+
     <Fact>
     Public Sub AwayMessageNameFallsBackToItsText()
         Assert.Equal("Lunch", New AwayMessage("Out to lunch", "Lunch", False).MessageName)
         Assert.Equal("Out to lunch back soon", New AwayMessage("Out to lunch" & ControlChars.CrLf & "back soon", "", False).MessageName)
         Assert.Equal(New String("x"c, 27) & "...", New AwayMessage(New String("x"c, 40), Nothing, False).MessageName)
+        Assert.Equal(String.Join(" ", Enumerable.Repeat("ab", 9)), New AwayMessage(String.Join(ControlChars.CrLf, Enumerable.Repeat("ab", 9)), "", False).MessageName)
     End Sub
 
     <Fact>
@@ -37,6 +51,7 @@ Public Class ClientTests
         users.SetUser(first)
         users.SetUser(second)
         users.SetUser(New StoredUser("nopass", False, True))
+        users.SetUser(New StoredUser("first", True, False))
         Assert.Equal(2, users.WithPasswordCount)
         Assert.Same(second, users.ConnectOnStartup)
         Assert.False(first.ConnectOnStartup)
@@ -70,6 +85,30 @@ Public Class ClientTests
         Assert.Equal(38.0!, config.MyFont.Size)
         config.TimeStampFormat = "[%h-%m-%s]"
         Assert.Matches("^\[\d\d-\d\d-\d\d\]$", config.TimeString)
+
+        ' The dialog keeps the format when its box is left empty.
+        Core.myAIMConfig = config
+        Dim screen As New ConfigScreen(New AwayMessageCollection, False)
+        screen.Show()
+        Find(Of TextBox)(screen, "txtTimeStampFormat").Text = ""
+        Find(Of Button)(screen, "btnOK").PerformClick()
+        Assert.Equal("[%h-%m-%s]", config.TimeStampFormat)
+        screen.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub SignInDialogTakesTheChoicesStoredForTheName()
+        Dim users As New StoredUserList
+        users.SetUser(New StoredUser("alice", True, True))
+        users.SetUser(New StoredUser("bob", True, False))
+        Dim dialog As New ConnectDialog
+        dialog.Users = users
+        dialog.ScreenName = "alice"
+        Assert.True(dialog.PasswordSet And dialog.AutoLogin)
+        dialog.ScreenName = "bob"
+        Assert.True(dialog.SavePassword)
+        Assert.False(dialog.AutoLogin)
+        dialog.Dispose()
     End Sub
 
     <Fact>
@@ -105,6 +144,12 @@ Public Class ClientTests
         Press(box, "one" & ControlChars.Cr & "two" & ControlChars.Cr)
         Assert.Equal({"one", "two"}, sent.ToArray())
         Assert.Equal("", box.Text)
+        ' Typing into the conversation box goes on in the input box.
+        Press(Find(Of RichTextBox)(window, "ConvoTextBox"), "hi")
+        Assert.Equal("hi", box.Text)
+        ' Logging turned on after the window opened has no log to write to.
+        Core.myAIMConfig.LogConversations = True
+        window.Close()
         window.Dispose()
     End Sub
 
@@ -124,6 +169,8 @@ Public Class ClientTests
 
         Dim list As New BuddyList
         list.LoadBuddyList(data)
+        list.LoadBuddyList(data)
+        Assert.Single(CType(GetType(BuddyRecord).GetField("StatusChangedEvent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(online), [Delegate]).GetInvocationList())
         Assert.Equal({"Friends (1/2)", "Family (1/1)", "Offline"}, list.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
         Assert.Equal("Off Line", list.Nodes(2).Nodes(0).Text)
         Assert.Equal({2, 3, 4}, {list.Nodes(0).Nodes(0).ImageIndex, list.Nodes(1).Nodes(0).ImageIndex, list.Nodes(2).Nodes(0).ImageIndex})
@@ -166,6 +213,19 @@ Public Class ClientTests
         Assert.True(Find(Of TextBox)(editor, "txtName").ReadOnly)
         window.Dispose()
         editor.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub GroupNameIsAskedForAgainWhenLeftEmpty()
+        Dim titles As New List(Of String)
+        Dim closer As Timer = CloseModals(titles)
+        Dim window As New GroupNameWindow
+        window.Show()
+        Find(Of Button)(window, "btnOK").PerformClick()
+        closer.Dispose()
+        Assert.Equal({"New group"}, titles.ToArray())
+        Assert.Equal(DialogResult.None, window.DialogResult)
+        window.Dispose()
     End Sub
 
     <Fact>

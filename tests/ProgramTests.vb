@@ -40,6 +40,8 @@ Public Class ProgramTests
             bob.Disconnect()
             Core.MainSocket.Disconnect()
             PumpUntil(Function() Core.MainSocket.User.SSI Is Nothing OrElse window.Controls.Find("OfflineView", True)(0).Visible)
+            ' A dropped connection leaves the menus signed out.
+            PumpUntil(Function() window.Menu.MenuItems(0).MenuItems.Cast(Of MenuItem).Single(Function(item) item.Text = "Sign In...").Enabled)
         Finally
             window.Dispose()
             DeleteUsers()
@@ -73,6 +75,25 @@ Public Class ProgramTests
             offline.Show()
             Assert.Equal(window.ClientSize.Width, offline.Width)
         Finally
+            window.Dispose()
+            DeleteUsers()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ListedUserWithoutHerDataIsAskedForThePassword()
+        SaveAlice(False)
+        IO.File.WriteAllText(IO.Path.Combine(Application.StartupPath, "users", "Alice Tester", "data.usr"), "")
+        Dim titles As New List(Of String)
+        Dim closer As Timer = ClientTests.CloseModals(titles)
+        Dim window As New MainForm
+        Try
+            window.Show()
+            Application.DoEvents()
+            CType(window.Controls.Find("LoginButton", True)(0), Button).PerformClick()
+            Assert.Equal({"MyAIM Messenger"}, titles.ToArray())
+        Finally
+            closer.Dispose()
             window.Dispose()
             DeleteUsers()
         End Try
