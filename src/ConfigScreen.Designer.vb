@@ -14,7 +14,7 @@ Partial Class ConfigScreen
 
     Friend WithEvents ConfigTabs As System.Windows.Forms.TabControl
     Friend WithEvents txtServer As System.Windows.Forms.TextBox
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblServer As System.Windows.Forms.Label
     Friend WithEvents GroupConnection As System.Windows.Forms.GroupBox
     Friend WithEvents lblPort As System.Windows.Forms.Label
     Friend WithEvents txtPort As System.Windows.Forms.TextBox
@@ -32,9 +32,9 @@ Partial Class ConfigScreen
     Friend WithEvents btnCancel As System.Windows.Forms.Button
     Friend WithEvents GroupStatusMessages As System.Windows.Forms.GroupBox
     Friend WithEvents ListMessages As System.Windows.Forms.ListBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents btnAdd As System.Windows.Forms.Button
+    Friend WithEvents btnEdit As System.Windows.Forms.Button
+    Friend WithEvents btnDelete As System.Windows.Forms.Button
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -53,14 +53,14 @@ Partial Class ConfigScreen
         Me.GroupConnection = New System.Windows.Forms.GroupBox
         Me.txtPort = New System.Windows.Forms.TextBox
         Me.lblPort = New System.Windows.Forms.Label
-        Me.Label1 = New System.Windows.Forms.Label
+        Me.lblServer = New System.Windows.Forms.Label
         Me.txtServer = New System.Windows.Forms.TextBox
         Me.tabStatus = New System.Windows.Forms.TabPage
         Me.GroupStatusMessages = New System.Windows.Forms.GroupBox
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.btnAdd = New System.Windows.Forms.Button
         Me.ListMessages = New System.Windows.Forms.ListBox
-        Me.Button2 = New System.Windows.Forms.Button
-        Me.Button3 = New System.Windows.Forms.Button
+        Me.btnEdit = New System.Windows.Forms.Button
+        Me.btnDelete = New System.Windows.Forms.Button
         Me.btnOK = New System.Windows.Forms.Button
         Me.btnCancel = New System.Windows.Forms.Button
         Me.ConfigTabs.SuspendLayout()
@@ -170,7 +170,7 @@ Partial Class ConfigScreen
         '
         Me.GroupConnection.Controls.Add(Me.txtPort)
         Me.GroupConnection.Controls.Add(Me.lblPort)
-        Me.GroupConnection.Controls.Add(Me.Label1)
+        Me.GroupConnection.Controls.Add(Me.lblServer)
         Me.GroupConnection.Controls.Add(Me.txtServer)
         Me.GroupConnection.Location = New System.Drawing.Point(8, 16)
         Me.GroupConnection.Name = "GroupConnection"
@@ -196,14 +196,14 @@ Partial Class ConfigScreen
         Me.lblPort.TabIndex = 2
         Me.lblPort.Text = "Port:"
         '
-        'Label1
+        'lblServer
         '
-        Me.Label1.BackColor = System.Drawing.Color.Transparent
-        Me.Label1.Location = New System.Drawing.Point(8, 32)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(48, 16)
-        Me.Label1.TabIndex = 1
-        Me.Label1.Text = "Server:"
+        Me.lblServer.BackColor = System.Drawing.Color.Transparent
+        Me.lblServer.Location = New System.Drawing.Point(8, 32)
+        Me.lblServer.Name = "lblServer"
+        Me.lblServer.Size = New System.Drawing.Size(48, 16)
+        Me.lblServer.TabIndex = 1
+        Me.lblServer.Text = "Server:"
         '
         'txtServer
         '
@@ -225,10 +225,10 @@ Partial Class ConfigScreen
         '
         'GroupStatusMessages
         '
-        Me.GroupStatusMessages.Controls.Add(Me.Button1)
+        Me.GroupStatusMessages.Controls.Add(Me.btnAdd)
         Me.GroupStatusMessages.Controls.Add(Me.ListMessages)
-        Me.GroupStatusMessages.Controls.Add(Me.Button2)
-        Me.GroupStatusMessages.Controls.Add(Me.Button3)
+        Me.GroupStatusMessages.Controls.Add(Me.btnEdit)
+        Me.GroupStatusMessages.Controls.Add(Me.btnDelete)
         Me.GroupStatusMessages.Location = New System.Drawing.Point(8, 16)
         Me.GroupStatusMessages.Name = "GroupStatusMessages"
         Me.GroupStatusMessages.Size = New System.Drawing.Size(272, 176)
@@ -236,12 +236,12 @@ Partial Class ConfigScreen
         Me.GroupStatusMessages.TabStop = False
         Me.GroupStatusMessages.Text = "Messages"
         '
-        'Button1
+        'btnAdd
         '
-        Me.Button1.Location = New System.Drawing.Point(8, 144)
-        Me.Button1.Name = "Button1"
-        Me.Button1.TabIndex = 1
-        Me.Button1.Text = "Add"
+        Me.btnAdd.Location = New System.Drawing.Point(8, 144)
+        Me.btnAdd.Name = "btnAdd"
+        Me.btnAdd.TabIndex = 1
+        Me.btnAdd.Text = "Add"
         '
         'ListMessages
         '
@@ -251,19 +251,19 @@ Partial Class ConfigScreen
         Me.ListMessages.Sorted = True
         Me.ListMessages.TabIndex = 0
         '
-        'Button2
+        'btnEdit
         '
-        Me.Button2.Location = New System.Drawing.Point(96, 144)
-        Me.Button2.Name = "Button2"
-        Me.Button2.TabIndex = 1
-        Me.Button2.Text = "Edit"
+        Me.btnEdit.Location = New System.Drawing.Point(96, 144)
+        Me.btnEdit.Name = "btnEdit"
+        Me.btnEdit.TabIndex = 1
+        Me.btnEdit.Text = "Edit"
         '
-        'Button3
+        'btnDelete
         '
-        Me.Button3.Location = New System.Drawing.Point(184, 144)
-        Me.Button3.Name = "Button3"
-        Me.Button3.TabIndex = 1
-        Me.Button3.Text = "Delete"
+        Me.btnDelete.Location = New System.Drawing.Point(184, 144)
+        Me.btnDelete.Name = "btnDelete"
+        Me.btnDelete.TabIndex = 1
+        Me.btnDelete.Text = "Delete"
         '
         'btnOK
         '

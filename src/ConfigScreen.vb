@@ -61,7 +61,7 @@ Public Class ConfigScreen
         Me.Close()
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Dim awaywindow As New NewAwayMessageWindow
         awaywindow.MustSave = True
         AddHandler awaywindow.Done, AddressOf AddAwayMessage
@@ -88,7 +88,7 @@ Public Class ConfigScreen
         Me.AwayMessages.Item(message.MessageName) = message
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub btnEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         Dim message As AwayMessage
         Dim awaywindow As NewAwayMessageWindow
 
@@ -108,7 +108,7 @@ Public Class ConfigScreen
 
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         If (Me.ListMessages.SelectedItem Is Nothing = False) Then
             If (MessageBox.Show("Are you sure you want to delete this away message?", "Delete away message", MessageBoxButtons.OKCancel, MessageBoxIcon.Question) = Windows.Forms.DialogResult.OK) Then
                 Me.AwayMessages.Remove(DirectCast(Me.ListMessages.SelectedItem, String))
