@@ -22,10 +22,10 @@ Partial Class ConvoWindow
         Me.components = New System.ComponentModel.Container
         Me.MainMenu1 = New System.Windows.Forms.MainMenu
         Me.FileMenu = New System.Windows.Forms.MenuItem
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem
+        Me.SaveMenuItem = New System.Windows.Forms.MenuItem
         Me.MenuItem3 = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem
+        Me.CloseMenuItem = New System.Windows.Forms.MenuItem
+        Me.EditMenu = New System.Windows.Forms.MenuItem
         Me.UndoMenuItem = New System.Windows.Forms.MenuItem
         Me.MenuItem8 = New System.Windows.Forms.MenuItem
         Me.CutMenuItem = New System.Windows.Forms.MenuItem
@@ -33,18 +33,18 @@ Partial Class ConvoWindow
         Me.PasteMenuItem = New System.Windows.Forms.MenuItem
         Me.DeleteMenuItem = New System.Windows.Forms.MenuItem
         Me.MenuItem13 = New System.Windows.Forms.MenuItem
-        Me.MenuItem14 = New System.Windows.Forms.MenuItem
+        Me.SelectAllMenuItem = New System.Windows.Forms.MenuItem
         Me.MenuItem15 = New System.Windows.Forms.MenuItem
-        Me.MenuItem16 = New System.Windows.Forms.MenuItem
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
-        Me.MenuItem7 = New System.Windows.Forms.MenuItem
+        Me.FontMenuItem = New System.Windows.Forms.MenuItem
+        Me.BuddyMenu = New System.Windows.Forms.MenuItem
+        Me.AddBuddyMenuItem = New System.Windows.Forms.MenuItem
         Me.MenuItem9 = New System.Windows.Forms.MenuItem
-        Me.MenuItem10 = New System.Windows.Forms.MenuItem
-        Me.MenuItem11 = New System.Windows.Forms.MenuItem
+        Me.WarnMenuItem = New System.Windows.Forms.MenuItem
+        Me.BlockMenuItem = New System.Windows.Forms.MenuItem
         Me.MenuItem12 = New System.Windows.Forms.MenuItem
-        Me.MenuItem19 = New System.Windows.Forms.MenuItem
-        Me.MenuItem17 = New System.Windows.Forms.MenuItem
-        Me.MenuItem18 = New System.Windows.Forms.MenuItem
+        Me.HistoryMenuItem = New System.Windows.Forms.MenuItem
+        Me.HelpMenu = New System.Windows.Forms.MenuItem
+        Me.AboutMenuItem = New System.Windows.Forms.MenuItem
         Me.Status = New System.Windows.Forms.StatusBar
         Me.StatusPanel = New System.Windows.Forms.StatusBarPanel
         Me.Panel1 = New System.Windows.Forms.Panel
@@ -53,7 +53,7 @@ Partial Class ConvoWindow
         Me.SendButton = New System.Windows.Forms.Button
         Me.Panel2 = New System.Windows.Forms.Panel
         Me.FontButton = New System.Windows.Forms.Button
-        Me.Button1 = New System.Windows.Forms.Button
+        Me.HistoryButton = New System.Windows.Forms.Button
         Me.Splitter1 = New System.Windows.Forms.Splitter
         Me.FontPicker = New System.Windows.Forms.FontDialog
         Me.InfoPanel = New System.Windows.Forms.Panel
@@ -69,34 +69,34 @@ Partial Class ConvoWindow
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.FileMenu, Me.MenuItem6, Me.MenuItem1, Me.MenuItem17})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.FileMenu, Me.EditMenu, Me.BuddyMenu, Me.HelpMenu})
         '
         'FileMenu
         '
         Me.FileMenu.Index = 0
-        Me.FileMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem4, Me.MenuItem3, Me.MenuItem2})
+        Me.FileMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.SaveMenuItem, Me.MenuItem3, Me.CloseMenuItem})
         Me.FileMenu.Text = "File"
         '
-        'MenuItem4
+        'SaveMenuItem
         '
-        Me.MenuItem4.Index = 0
-        Me.MenuItem4.Text = "Save conversation..."
+        Me.SaveMenuItem.Index = 0
+        Me.SaveMenuItem.Text = "Save conversation..."
         '
         'MenuItem3
         '
         Me.MenuItem3.Index = 1
         Me.MenuItem3.Text = "-"
         '
-        'MenuItem2
+        'CloseMenuItem
         '
-        Me.MenuItem2.Index = 2
-        Me.MenuItem2.Text = "Close"
+        Me.CloseMenuItem.Index = 2
+        Me.CloseMenuItem.Text = "Close"
         '
-        'MenuItem6
+        'EditMenu
         '
-        Me.MenuItem6.Index = 1
-        Me.MenuItem6.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.UndoMenuItem, Me.MenuItem8, Me.CutMenuItem, Me.CopyMenuItem, Me.PasteMenuItem, Me.DeleteMenuItem, Me.MenuItem13, Me.MenuItem14, Me.MenuItem15, Me.MenuItem16})
-        Me.MenuItem6.Text = "Edit"
+        Me.EditMenu.Index = 1
+        Me.EditMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.UndoMenuItem, Me.MenuItem8, Me.CutMenuItem, Me.CopyMenuItem, Me.PasteMenuItem, Me.DeleteMenuItem, Me.MenuItem13, Me.SelectAllMenuItem, Me.MenuItem15, Me.FontMenuItem})
+        Me.EditMenu.Text = "Edit"
         '
         'UndoMenuItem
         '
@@ -137,70 +137,70 @@ Partial Class ConvoWindow
         Me.MenuItem13.Index = 6
         Me.MenuItem13.Text = "-"
         '
-        'MenuItem14
+        'SelectAllMenuItem
         '
-        Me.MenuItem14.Index = 7
-        Me.MenuItem14.Shortcut = System.Windows.Forms.Shortcut.CtrlA
-        Me.MenuItem14.Text = "Select All"
+        Me.SelectAllMenuItem.Index = 7
+        Me.SelectAllMenuItem.Shortcut = System.Windows.Forms.Shortcut.CtrlA
+        Me.SelectAllMenuItem.Text = "Select All"
         '
         'MenuItem15
         '
         Me.MenuItem15.Index = 8
         Me.MenuItem15.Text = "-"
         '
-        'MenuItem16
+        'FontMenuItem
         '
-        Me.MenuItem16.Index = 9
-        Me.MenuItem16.Text = "Change Font..."
+        Me.FontMenuItem.Index = 9
+        Me.FontMenuItem.Text = "Change Font..."
         '
-        'MenuItem1
+        'BuddyMenu
         '
-        Me.MenuItem1.Index = 2
-        Me.MenuItem1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem7, Me.MenuItem9, Me.MenuItem10, Me.MenuItem11, Me.MenuItem12, Me.MenuItem19})
-        Me.MenuItem1.Text = "Buddy"
+        Me.BuddyMenu.Index = 2
+        Me.BuddyMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.AddBuddyMenuItem, Me.MenuItem9, Me.WarnMenuItem, Me.BlockMenuItem, Me.MenuItem12, Me.HistoryMenuItem})
+        Me.BuddyMenu.Text = "Buddy"
         '
-        'MenuItem7
+        'AddBuddyMenuItem
         '
-        Me.MenuItem7.Index = 0
-        Me.MenuItem7.Text = "Add to buddy list..."
+        Me.AddBuddyMenuItem.Index = 0
+        Me.AddBuddyMenuItem.Text = "Add to buddy list..."
         '
         'MenuItem9
         '
         Me.MenuItem9.Index = 1
         Me.MenuItem9.Text = "-"
         '
-        'MenuItem10
+        'WarnMenuItem
         '
-        Me.MenuItem10.Enabled = False
-        Me.MenuItem10.Index = 2
-        Me.MenuItem10.Text = "Warn buddy..."
+        Me.WarnMenuItem.Enabled = False
+        Me.WarnMenuItem.Index = 2
+        Me.WarnMenuItem.Text = "Warn buddy..."
         '
-        'MenuItem11
+        'BlockMenuItem
         '
-        Me.MenuItem11.Enabled = False
-        Me.MenuItem11.Index = 3
-        Me.MenuItem11.Text = "Block buddy..."
+        Me.BlockMenuItem.Enabled = False
+        Me.BlockMenuItem.Index = 3
+        Me.BlockMenuItem.Text = "Block buddy..."
         '
         'MenuItem12
         '
         Me.MenuItem12.Index = 4
         Me.MenuItem12.Text = "-"
         '
-        'MenuItem19
+        'HistoryMenuItem
         '
-        Me.MenuItem19.Index = 5
-        Me.MenuItem19.Text = "View message history"
+        Me.HistoryMenuItem.Index = 5
+        Me.HistoryMenuItem.Text = "View message history"
         '
-        'MenuItem17
+        'HelpMenu
         '
-        Me.MenuItem17.Index = 3
-        Me.MenuItem17.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem18})
-        Me.MenuItem17.Text = "Help"
+        Me.HelpMenu.Index = 3
+        Me.HelpMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.AboutMenuItem})
+        Me.HelpMenu.Text = "Help"
         '
-        'MenuItem18
+        'AboutMenuItem
         '
-        Me.MenuItem18.Index = 0
-        Me.MenuItem18.Text = "About..."
+        Me.AboutMenuItem.Index = 0
+        Me.AboutMenuItem.Text = "About..."
         '
         'Status
         '
@@ -262,7 +262,7 @@ Partial Class ConvoWindow
         'Panel2
         '
         Me.Panel2.Controls.Add(Me.FontButton)
-        Me.Panel2.Controls.Add(Me.Button1)
+        Me.Panel2.Controls.Add(Me.HistoryButton)
         Me.Panel2.Cursor = System.Windows.Forms.Cursors.Default
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Top
         Me.Panel2.Location = New System.Drawing.Point(0, 0)
@@ -278,13 +278,13 @@ Partial Class ConvoWindow
         Me.FontButton.TabIndex = 0
         Me.FontButton.Text = "Font"
         '
-        'Button1
+        'HistoryButton
         '
-        Me.Button1.Location = New System.Drawing.Point(80, 0)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(80, 24)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "History"
+        Me.HistoryButton.Location = New System.Drawing.Point(80, 0)
+        Me.HistoryButton.Name = "HistoryButton"
+        Me.HistoryButton.Size = New System.Drawing.Size(80, 24)
+        Me.HistoryButton.TabIndex = 0
+        Me.HistoryButton.Text = "History"
         '
         'Splitter1
         '
@@ -385,30 +385,30 @@ Partial Class ConvoWindow
     Private WithEvents Panel2 As System.Windows.Forms.Panel
     Private WithEvents StatusPanel As System.Windows.Forms.StatusBarPanel
     Private WithEvents FontPicker As System.Windows.Forms.FontDialog
-    Private WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Private WithEvents EditMenu As System.Windows.Forms.MenuItem
     Private WithEvents FontButton As System.Windows.Forms.Button
     Private WithEvents CopyMenuItem As System.Windows.Forms.MenuItem
-    Private WithEvents MenuItem18 As System.Windows.Forms.MenuItem
+    Private WithEvents AboutMenuItem As System.Windows.Forms.MenuItem
     Private WithEvents TypingTimer As System.Windows.Forms.Timer
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents BuddyMenu As System.Windows.Forms.MenuItem
+    Friend WithEvents AddBuddyMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents WarnMenuItem As System.Windows.Forms.MenuItem
+    Friend WithEvents BlockMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem19 As System.Windows.Forms.MenuItem
+    Friend WithEvents HistoryMenuItem As System.Windows.Forms.MenuItem
     Friend WithEvents SaveConvoDialog As System.Windows.Forms.SaveFileDialog
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents HistoryButton As System.Windows.Forms.Button
     Private WithEvents CutMenuItem As System.Windows.Forms.MenuItem
     Private WithEvents UndoMenuItem As System.Windows.Forms.MenuItem
-    Private WithEvents MenuItem17 As System.Windows.Forms.MenuItem
-    Private WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Private WithEvents HelpMenu As System.Windows.Forms.MenuItem
+    Private WithEvents CloseMenuItem As System.Windows.Forms.MenuItem
     Private WithEvents MenuItem3 As System.Windows.Forms.MenuItem
-    Private WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Private WithEvents SaveMenuItem As System.Windows.Forms.MenuItem
     Private WithEvents MenuItem8 As System.Windows.Forms.MenuItem
-    Private WithEvents MenuItem16 As System.Windows.Forms.MenuItem
+    Private WithEvents FontMenuItem As System.Windows.Forms.MenuItem
     Private WithEvents MenuItem15 As System.Windows.Forms.MenuItem
-    Private WithEvents MenuItem14 As System.Windows.Forms.MenuItem
+    Private WithEvents SelectAllMenuItem As System.Windows.Forms.MenuItem
     Private WithEvents MenuItem13 As System.Windows.Forms.MenuItem
 #End Region
 

@@ -128,7 +128,7 @@ Public Class ConvoWindow
         DeleteMenuItem.Enabled = True
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub CloseMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CloseMenuItem.Click
         Me.Close()
     End Sub
 
@@ -152,7 +152,7 @@ Public Class ConvoWindow
         MessageToSendTextBox.selectedtext = ""
     End Sub
 
-    Private Sub MenuItem14_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
+    Private Sub SelectAllMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectAllMenuItem.Click
         MessageToSendTextBox.SelectAll()
     End Sub
 
@@ -444,7 +444,7 @@ Public Class ConvoWindow
     End Sub
 
 
-    Private Sub FontClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem16.Click, FontButton.Click
+    Private Sub FontClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FontMenuItem.Click, FontButton.Click
 
         FontPicker.Font = Core.myAIMConfig.MyFont
         If FontPicker.ShowDialog = Windows.Forms.DialogResult.OK Then
@@ -524,11 +524,11 @@ Public Class ConvoWindow
         Return Nothing
     End Function
 
-    Private Sub MenuItem7_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
+    Private Sub AddBuddyMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AddBuddyMenuItem.Click
         RaiseEvent AddBuddy(ConvoWindowBuddy)
     End Sub
 
-    Private Sub MenuItem19_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem19.Click, Button1.Click
+    Private Sub HistoryMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HistoryMenuItem.Click, HistoryButton.Click
         Try
             ' The file opens in whatever program is associated with .txt. The catch covers a buddy
             ' with no log yet.
@@ -538,7 +538,7 @@ Public Class ConvoWindow
         End Try
     End Sub
 
-    Private Sub MenuItem4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+    Private Sub SaveMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveMenuItem.Click
         If SaveConvoDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' The file dialog filter and default extension are .rtf.
             ConvoTextBox.SaveFile(SaveConvoDialog.FileName)
