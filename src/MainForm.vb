@@ -245,14 +245,14 @@ Public Class MainForm
     Private Sub UpdateMyStatus()
         Me.StatusDisplay.ScreenName = MainSocket.User.FullScreenName
         If (MainSocket.User.UserAway) Then
-            Dim CurrentAMWindow As AwayMessage = CType(MainSocket.User.GetObject("CurrentAwayMessage"), AwayMessage)
+            Dim CurrentAwayMessage As AwayMessage = CType(MainSocket.User.GetObject("CurrentAwayMessage"), AwayMessage)
 
             Notify.Icon = CType(Core.GraphicResources.GetObject("tray_away"), System.Drawing.Icon)
 
-            If CurrentAMWindow Is Nothing Then
+            If CurrentAwayMessage Is Nothing Then
                 StatusDisplay.StatusMessage = "Away"
             Else
-                StatusDisplay.StatusMessage = CurrentAMWindow.MessageName
+                StatusDisplay.StatusMessage = CurrentAwayMessage.MessageName
             End If
 
             Notify.Text = MainSocket.User.FullScreenName & " (" & StatusDisplay.StatusMessage & ")"

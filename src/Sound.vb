@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 Public Class Sound
 
     Private Declare Auto Function PlaySound Lib "winmm.dll" ( _
-                        ByVal ByVallpszSoundName As String, _
+                        ByVal lpszSoundName As String, _
                         ByVal hModule As Int32, _
                         ByVal dwFlags As Int32) As Int32
 

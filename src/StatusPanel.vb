@@ -77,7 +77,7 @@ Public Class StatusPanel
         End If
     End Sub
 
-    Private Sub PrettyButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStatusSet.Click
+    Private Sub btnStatusSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStatusSet.Click
         ' AwayMenu must be set before the button is clicked. The menu opens 1 pixel below the
         ' button.
         StatusPanelAwayMenu.Show(btnStatusSet, New Point(0, btnStatusSet.Height + 1))

@@ -50,13 +50,13 @@ Public Class UserPanel
 #End Region
 #End Region
 
-#Region "FS Menthods"
+#Region "FS Methods"
 
 
 #Region "Actions"
 
 #Region "login"
-    Private Sub Button1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoginButton.Click
+    Private Sub LoginButtonClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoginButton.Click
         RaiseEvent LoginWithThis(User)
     End Sub
 #End Region
