@@ -26,7 +26,7 @@
             End If
         End Get
         Set(ByVal Value As String)
-            AwayMessageData("Name") = value
+            AwayMessageData("Name") = Value
         End Set
     End Property
     Public Property AutoReply() As Boolean

@@ -149,7 +149,7 @@ Public Class ConvoWindow
     End Sub
 
     Private Sub DeleteMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DeleteMenuItem.Click
-        MessageToSendTextBox.selectedtext = ""
+        MessageToSendTextBox.SelectedText = ""
     End Sub
 
     Private Sub SelectAllMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SelectAllMenuItem.Click
@@ -222,7 +222,7 @@ Public Class ConvoWindow
     Public Function EncodeHTML(ByVal str As String) As String
         ' Encoding comes first so characters the user typed, like "<", are sent as text and not as
         ' markup.
-        str = HttpUtility.HTMLEncode(str)
+        str = HttpUtility.HtmlEncode(str)
         str = Replace(str, Chr(13) & Chr(10), "<br>")
 
         ' Each colour channel becomes two lowercase hex digits. For example, R=255, G=0, B=10
@@ -291,7 +291,7 @@ Public Class ConvoWindow
         End If
         'Now put the message text in the message box
         'by getting the message and putting it into the appropriate box
-        ConvoTextBox.SelectionStart = ConvoTextBox.Text.length
+        ConvoTextBox.SelectionStart = ConvoTextBox.Text.Length
         ' SelectionStart is set to the end with nothing selected, so SelectedText is empty and
         ' each "SelectedText & x" assignment inserts x at the end. The selection font and colour
         ' set just before apply to whatever is inserted next, so each colour must be set before
@@ -314,7 +314,7 @@ Public Class ConvoWindow
         ConvoTextBox.SelectionColor = System.Drawing.Color.Black
         'set the message text to black
 
-        ConvoTextBox.SelectedText = ConvoTextBox.SelectedText & StripHtml(message.MessageString) & ControlChars.NewLine
+        ConvoTextBox.SelectedText = ConvoTextBox.SelectedText & StripHTML(message.MessageString) & ControlChars.NewLine
 
 
         LastRecievedMessageTime = "Last message recieved at " & Date.Now & "."
@@ -362,7 +362,7 @@ Public Class ConvoWindow
         'Now put the message text in the message box
 
         'by getting the message and putting it into the appropriate box
-        ConvoTextBox.SelectionStart = ConvoTextBox.Text.length
+        ConvoTextBox.SelectionStart = ConvoTextBox.Text.Length
         ConvoTextBox.SelectionFont = Core.myAIMConfig.MyFont
         ConvoTextBox.SelectionColor = System.Drawing.Color.Blue
         If Core.myAIMConfig.UseTimeStamp Then
