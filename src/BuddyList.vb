@@ -187,8 +187,7 @@ Public Class BuddyList
         Return node
     End Function
     Public Function CreateGroupNode(ByVal group As Connection.SSI.GroupRecord) As GroupNode
-        Dim node As GroupNode = New GroupNode(group)
-        Return node
+        Return New GroupNode(group)
     End Function
     Public Sub UpdateStatus(ByVal node As BuddyNode)
         Me.UpdateStatus(node.Tag)
@@ -246,8 +245,7 @@ Public Class BuddyList
         Select Case result
             Case Connection.SSIEditResult.Success
                 Dim ui As BuddyNode = Me.CreateBuddyNode(Buddy)
-                Dim ug As GroupNode = CType(Buddy.Group.Tag, GroupNode)
-                ug.AddBuddy(ui)
+                CType(Buddy.Group.Tag, GroupNode).AddBuddy(ui)
                 Me.UpdateStatus(ui)
                 MessageBox.Show(Buddy.FullScreenName & " added successfully.", "Add new buddy", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Case Connection.SSIEditResult.BuddyExists
@@ -283,8 +281,7 @@ Public Class BuddyList
         End If
         Dim Buddy As Connection.SSI.BuddyRecord = CType(state, Connection.SSI.BuddyRecord)
         Dim ui As BuddyNode = CType(Buddy.Tag, BuddyNode)
-        Dim ug As GroupNode = ui.Group
-        ug.RemoveBuddy(ui)
+        ui.Group.RemoveBuddy(ui)
     End Sub
     Private Sub RemoveGroupComplete(ByVal result As Integer, ByVal state As Object)
         If result = Connection.SSIEditResult.Success Then
@@ -316,9 +313,9 @@ Public Class BuddyList
         If Me.NewBuddyWindow Is Nothing Then
             If Not Me.SelectedNode Is Nothing Then
                 If Me.SelectedNode.GetType Is GetType(GroupNode) Then
-                    Me.NewBuddyWindow = New BuddyListEditor(Me.BuddyData.Master, CType(CType(Me.SelectedNode, GroupNode).Tag, Connection.SSI.SSIItem).GroupID())
+                    Me.NewBuddyWindow = New BuddyListEditor(Me.BuddyData.Master, CType(Me.SelectedNode, GroupNode).Tag.GroupID)
                 ElseIf Me.SelectedNode.GetType Is GetType(BuddyNode) Then
-                    Me.NewBuddyWindow = New BuddyListEditor(Me.BuddyData.Master, CType(CType(Me.SelectedNode, BuddyNode).Tag, Connection.SSI.SSIItem).GroupID())
+                    Me.NewBuddyWindow = New BuddyListEditor(Me.BuddyData.Master, CType(Me.SelectedNode, BuddyNode).Tag.GroupID)
                 End If
             Else
                 Me.NewBuddyWindow = New BuddyListEditor(Me.BuddyData.Master)

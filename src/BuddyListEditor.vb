@@ -81,8 +81,7 @@ Public Class BuddyListEditor
         ' Only top-level nodes are searched. Leaving right after Remove avoids enumerating a
         ' collection that just changed, and no match leaves the tree as is.
         For Each node In GroupTree.Nodes
-            Dim ID As UInt16 = CType(node.Tag, UInt16)
-            If ID.Equals(group.GroupID) Then
+            If CType(node.Tag, UInt16).Equals(group.GroupID) Then
                 node.Remove()
                 Exit Sub
             End If
@@ -92,8 +91,7 @@ Public Class BuddyListEditor
     Public Sub RenameGroup(ByVal group As GroupRecord)
         Dim node As TreeNode
         For Each node In GroupTree.Nodes
-            Dim ID As UInt16 = CType(node.Tag, UInt16)
-            If ID.Equals(group.GroupID) Then
+            If CType(node.Tag, UInt16).Equals(group.GroupID) Then
                 node.Text = group.Name
                 Exit Sub
             End If
@@ -106,9 +104,7 @@ Public Class BuddyListEditor
     ''' </summary>
     Private Sub btnNewGroupClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewGroup.Click
         Dim nameWindow As New GroupNameWindow
-        Dim response As DialogResult = nameWindow.ShowDialog()
-
-        If response = Windows.Forms.DialogResult.OK Then
+        If nameWindow.ShowDialog() = Windows.Forms.DialogResult.OK Then
             RaiseEvent NewGroup(nameWindow.GroupName)
         End If
         nameWindow.Dispose()

@@ -39,7 +39,7 @@ Public Class BuddyNode
         'membership in a particular special group.
 
         'What we will deal with here is warning level and custom handles
-        Dim Buddy As BuddyRecord = CType(Me.Tag, BuddyRecord)
+        Dim Buddy As BuddyRecord = Me.Tag
 
         'First the screen name
         Me.Text = Buddy.FullScreenName

@@ -140,7 +140,7 @@ Public Class ConnectDialog
             Else
                 ConnectDialogPasswordIsSet = False
                 txtPassword.Clear()
-                txtPassword.PasswordChar = CType("*", Char)
+                txtPassword.PasswordChar = "*"c
             End If
         End Set
     End Property

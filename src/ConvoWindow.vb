@@ -102,10 +102,9 @@ Public Class ConvoWindow
     End Sub
 
     Public Sub TypingNotification(ByVal sender As Connection.SSI.BuddyRecord, ByVal type As Connection.TypingNotificationType)
-        Dim arguments As Object() = {sender, type}
         ' BeginInvoke runs the update on the thread that owns the window and returns without
         ' waiting, so this handler can be raised from any thread.
-        Me.BeginInvoke(New Connection.SSI.TypingNotificationRecievedHandler(AddressOf UpdateTypingStatus), arguments)
+        Me.BeginInvoke(New Connection.SSI.TypingNotificationRecievedHandler(AddressOf UpdateTypingStatus), New Object() {sender, type})
     End Sub
 
     Public Sub StatusChanged(ByVal sender As Connection.SSI.BuddyRecord)

@@ -47,8 +47,7 @@ Public Class MainForm
         End If
 
         'set the last WH
-        Dim s As Size = Core.myAIMConfig.LastWH
-        If Not (s.IsEmpty) Then
+        If Not (Core.myAIMConfig.LastWH.IsEmpty) Then
             'we have WH - get it
             Me.Size = Core.myAIMConfig.LastWH
         Else
