@@ -97,8 +97,7 @@ Public Class ConvoWindow
         Me.InitializeComponent()
         Icon = CType(Core.GraphicResources.GetObject("icon_message"), System.Drawing.Icon)
 
-        MessageToSendTextBox.Font = Core.myAIMConfig.MyFont
-        MessageToSendTextBox.ForeColor = Core.myAIMConfig.MyFontColor
+        FontChange()
     End Sub
 
     Public Sub TypingNotification(ByVal sender As Connection.SSI.BuddyRecord, ByVal type As Connection.TypingNotificationType)
