@@ -192,6 +192,8 @@ Public Class OfflinePanel
 
     Private Sub RemovePanel(ByRef sender As UserPanel)
         StoredUsers.Remove(sender.User.ScreenName)
+        ' Forgotten, so that the next Offline, the one on exit too, does not save her again.
+        If Not SelectedUser Is Nothing AndAlso SelectedUser.ScreenName = sender.User.ScreenName Then SelectedUser = Nothing
         UserPanelList1.Remove(sender)
         ' A failed delete is ignored; the entry is already gone from the list, which is saved
         ' anyway.

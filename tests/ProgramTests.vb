@@ -99,9 +99,40 @@ Public Class ProgramTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DeletedUserStaysDeletedAfterExit()
+        SaveAlice(True)
+        ' The Yes of the delete box.
+        Dim answer As New Timer With {.Interval = 100}
+        AddHandler answer.Tick, Sub()
+                                    For Each modal As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToArray()
+                                        modal.DialogResult = DialogResult.Yes
+                                    Next
+                                End Sub
+        Dim window As New MainForm
+        Try
+            window.Show()
+            PumpUntil(Function() window.List.Nodes.Count = 3)
+            Core.MainSocket.Disconnect()
+            PumpUntil(Function() window.Controls.Find("DeleteButton", True).Any(Function(button) button.Visible))
+            answer.Start()
+            CType(window.Controls.Find("DeleteButton", True)(0), Button).PerformClick()
+            CType(GetType(MainForm).GetProperty("TrayMenuExit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(window), MenuItem).PerformClick()
+            PumpUntil(Function() Not window.Visible)
+            Assert.False(StoredUserList.Load("users.dat").Contains("Alice Tester"))
+            Assert.False(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "users", "Alice Tester", "data.usr")))
+        Finally
+            answer.Dispose()
+            window.Dispose()
+            DeleteUsers()
+        End Try
+    End Sub
+
     ''' <summary>Saves Alice with her password, as the Sign In dialog does, against the stand-in.</summary>
     Private Sub SaveAlice(ByVal connectOnStartup As Boolean)
         Core.myAIMConfig = New ConfigurationClass
+        ' Each window gets its own socket; the disposed windows of earlier tests still listen on theirs.
+        Core.MainSocket = New OscarSocket
         Core.myAIMConfig.Server = "127.0.0.1"
         Core.myAIMConfig.Port = Server.Port
         Dim userFolder As String = IO.Path.Combine(Application.StartupPath, "users", "Alice Tester")
