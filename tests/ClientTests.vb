@@ -11,13 +11,13 @@ Public Class ClientTests
         Return CType(parent.Controls.Find(name, True)(0), T)
     End Function
 
-    ''' <summary>Closes each modal window the code opens, as the user would, and keeps its title.</summary>
-    Friend Shared Function CloseModals(ByVal titles As List(Of String)) As Timer
+    ''' <summary>Closes each modal window the code opens with the answer given, as the user would, and keeps its title.</summary>
+    Friend Shared Function CloseModals(ByVal titles As List(Of String), Optional ByVal answer As DialogResult = DialogResult.Cancel) As Timer
         Dim closer As New Timer With {.Interval = 100}
         AddHandler closer.Tick, Sub()
                                     For Each modal As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToArray()
                                         titles.Add(modal.Text)
-                                        modal.Close()
+                                        modal.DialogResult = answer
                                     Next
                                 End Sub
         closer.Start()

@@ -102,27 +102,22 @@ Public Class ProgramTests
     <Fact>
     Public Sub DeletedUserStaysDeletedAfterExit()
         SaveAlice(True)
-        ' The Yes of the delete box.
-        Dim answer As New Timer With {.Interval = 100}
-        AddHandler answer.Tick, Sub()
-                                    For Each modal As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Modal).ToArray()
-                                        modal.DialogResult = DialogResult.Yes
-                                    Next
-                                End Sub
+        Dim titles As New List(Of String)
+        Dim closer As Timer = ClientTests.CloseModals(titles, DialogResult.Yes)
         Dim window As New MainForm
         Try
             window.Show()
             PumpUntil(Function() window.List.Nodes.Count = 3)
             Core.MainSocket.Disconnect()
             PumpUntil(Function() window.Controls.Find("DeleteButton", True).Any(Function(button) button.Visible))
-            answer.Start()
             CType(window.Controls.Find("DeleteButton", True)(0), Button).PerformClick()
             CType(GetType(MainForm).GetProperty("TrayMenuExit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(window), MenuItem).PerformClick()
             PumpUntil(Function() Not window.Visible)
             Assert.False(StoredUserList.Load("users.dat").Contains("Alice Tester"))
             Assert.False(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "users", "Alice Tester", "data.usr")))
+            Assert.Equal({"Remove user"}, titles.ToArray())
         Finally
-            answer.Dispose()
+            closer.Dispose()
             window.Dispose()
             DeleteUsers()
         End Try
